@@ -143,7 +143,7 @@ Public Class MoviesBO
     ''' the name unchanged.
     ''' </summary>
     Protected Overloads Sub AddBrokenRule(ByVal Field As MoviesBOFieldNames, ByVal ErrorMessage As String)
-        MyBase.AddBrokenRule(CType(Field, System.Enum), ErrorMessage)
+        MyBase.AddBrokenRule(Field, ErrorMessage)
     End Sub
 
     Protected Overloads Sub AddBrokenRule(ByVal FieldName As String, ByVal ErrorMessage As String)
@@ -151,7 +151,7 @@ Public Class MoviesBO
     End Sub
 
     Protected Overloads Sub AddBrokenRuleByKey(ByVal Field As MoviesBOFieldNames, ByVal ErrorMessageKey As String)
-        MyBase.AddBrokenRuleByKey(CType(Field, System.Enum), ErrorMessageKey)
+        MyBase.AddBrokenRuleByKey(Field, ErrorMessageKey)
     End Sub
 
     Protected Overloads Sub AddBrokenRuleByKey(ByVal FieldName As String, ByVal ErrorMessageKey As String)
@@ -276,14 +276,14 @@ Public Class MoviesBO
         ' descriptors.
         _FieldEnums.Add(MoviesBOFieldNames.CUSTOM_FIELD.ToString(), MoviesBOFieldNames.CUSTOM_FIELD)
         _FieldLengths = New System.Collections.Generic.Dictionary(Of String, Integer)(3)
-        _FieldLengths.Add("mv_pk", CInt(0L))
+        _FieldLengths.Add("mv_pk", 0)
         ' Only the title has a length, 254. The integer fields carry 0.
-        _FieldLengths.Add("mv_title", CInt(254L))
-        _FieldLengths.Add("mv_year", CInt(0L))
+        _FieldLengths.Add("mv_title", 254)
+        _FieldLengths.Add("mv_year", 0)
         _FieldNativeDbTypes = New System.Collections.Generic.Dictionary(Of String, Integer)(3)
-        _FieldNativeDbTypes.Add("mv_pk", CInt(3L))
-        _FieldNativeDbTypes.Add("mv_title", CInt(201L))
-        _FieldNativeDbTypes.Add("mv_year", CInt(3L))
+        _FieldNativeDbTypes.Add("mv_pk", 3)
+        _FieldNativeDbTypes.Add("mv_title", 201)
+        _FieldNativeDbTypes.Add("mv_year", 3)
         ' No permission keys are added, so this dictionary stays empty for every field.
         _FieldPermissionKeys = New System.Collections.Generic.Dictionary(Of String, String)(3)
     End Sub
