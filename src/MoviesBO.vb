@@ -281,9 +281,9 @@ Public Class MoviesBO
         _FieldLengths.Add("mv_title", 254)
         _FieldLengths.Add("mv_year", 0)
         _FieldNativeDbTypes = New System.Collections.Generic.Dictionary(Of String, Integer)(3)
-        _FieldNativeDbTypes.Add("mv_pk", 3)
-        _FieldNativeDbTypes.Add("mv_title", 201)
-        _FieldNativeDbTypes.Add("mv_year", 3)
+        _FieldNativeDbTypes.Add("mv_pk", System.Data.OleDb.OleDbType.Integer)
+        _FieldNativeDbTypes.Add("mv_title", System.Data.OleDb.OleDbType.LongVarChar)
+        _FieldNativeDbTypes.Add("mv_year", System.Data.OleDb.OleDbType.Integer)
         ' No permission keys are added, so this dictionary stays empty for every field.
         _FieldPermissionKeys = New System.Collections.Generic.Dictionary(Of String, String)(3)
     End Sub
